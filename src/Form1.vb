@@ -56,7 +56,7 @@ Public Class Form1
     Private Sub MenuActionExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
 
 
-        ' shutDown ends the process with End, so this form's closing events never run.
+        ' shutDown closes the port and the database, then Application.Exit closes every form and ends the program.
         shutDown()
 
     End Sub

@@ -1,6 +1,6 @@
 Imports BeltaTec.CommRoutines
 Imports BeltaTec.DataRoutines
-Module MiscRoutines
+Partial Module MiscRoutines
     ''' <summary>
     ''' Holds one borehole's row. Fields stay at their defaults until the full constructor or read()
     ''' fills them.
@@ -343,13 +343,6 @@ Module MiscRoutines
         commExec(strSQL)
         strSQL = "delete from reading where SiteCode = '" & sqlText(strSiteCode) & "' and BoreholeNo = '" & sqlText(strHole) & "'"
         commExec(strSQL)
-    End Sub
-    ''' <summary>
-    ''' Make an informative sound
-    ''' </summary>
-    ''' <remarks></remarks>
-    Friend Sub myBeep()
-        PlaySound("\windows\Utopia Asterisk.wav", IntPtr.Zero, PlaySoundFlags.SND_FILENAME Or PlaySoundFlags.SND_ASYNC)
     End Sub
     ''' <summary>
     ''' Set the button back to the enabled colours

@@ -7,15 +7,11 @@ Imports System.threading
 ''' One shared reference per screen; each setup routine closes the others and shows a fresh instance
 ''' of its own.
 ''' </summary>
-Module MiscRoutines
+Partial Module MiscRoutines
 
 #Region " == Module Variables == "
-    Public resMgr As ResourceManager                           ' At runtime we'll set this to our string table based on current UI culture
-
-    Public frmWelcome As Form1
-    Public frmSetup As frmSetup
-    Public frmUser As frmUser
-    Public frmCal As frmCal
+    Public frmSetup As FormSet1
+    Public frmUser As FormUse1
 #End Region
 
 #Region " == Means of leaving a form without closing it =="
@@ -32,44 +28,6 @@ Module MiscRoutines
         frmWelcome = New Form1
         frmWelcome.Show()
     End Sub
-
-    Public Sub setupSetupForm()
-        frmWelcome.Close()
-        frmUser.Close()
-        frmCal.Close()
-        frmSetup = Nothing
-        frmSetup = New frmSetup
-        frmSetup.Show()
-    End Sub
-
-    Public Sub setupUserForm()
-        frmWelcome.Close()
-        frmSetup.Close()
-        frmCal.Close()
-        frmUser = Nothing
-        frmUser = New frmUser
-        frmUser.Show()
-    End Sub
-
-    Public Sub setupCalForm()
-        frmWelcome.Close()
-        frmWelcome.Close()
-        frmSetup.Close()
-        frmUser.Close()
-        frmCal = Nothing
-        frmCal = New frmcal
-        frmCal.Show()
-    End Sub
-
-
-    ''' <summary>
-    ''' End stops the process at once, running no closing handlers and disposing nothing.
-    ''' </summary>
-    Public Sub shutDown()
-
-        End
-    End Sub
-
 
     Public Sub myBeep()
 
