@@ -1,4 +1,5 @@
--- Schema of the logger's database (DB_ZALRIDOR2.sdf). Text keys ignore trailing spaces, as SQL Server CE does.
+-- Schema of the logger's database (DB_ZALRIDOR2.sdf). Text keys ignore trailing spaces, and the
+-- distances typed in refuse text that is not a number, as in SQL Server CE.
 create table Site (
   SiteCode nvarchar(6) collate rtrim primary key,
   SiteName nvarchar(50),
@@ -8,8 +9,8 @@ create table Site (
 create table Borehole (
   SiteCode nvarchar(6) collate rtrim,
   BoreholeNo nvarchar(6) collate rtrim,
-  StartDepth numeric(8,2),
-  TubeLength numeric(8,2),
+  StartDepth numeric(8,2) check (typeof(StartDepth) <> 'text'),
+  TubeLength numeric(8,2) check (typeof(TubeLength) <> 'text'),
   Interval smallint,
   A0Dir nvarchar(10),
   Units nchar(1),

@@ -160,11 +160,13 @@ Public Class FormSet2
         btnAmend.Enabled = False
         txtBorehole.Visible = False
         ' The combo is made visible before SelectedIndex is set. That way the change handler loads
-        ' the first hole into the fields.
+        ' the first hole into the fields; Mono raises no change when the index is already 0, so
+        ' getHole is then called here.
         cmbBorehole.Visible = True
         btnDelete.Visible = True
         blnAllDone = True
         cmbBorehole.SelectedIndex = 0
+        If NeworAmend = "N" Then getHole()
         MenuItem5.Enabled = True
     End Sub
 

@@ -116,6 +116,9 @@ Public Class AdminTests
                  holes.btnSave.PerformClick()
                  Assert.Equal({Prompt("Nodata"), Prompt("Flds"), Prompt("Flds")}, Shown)
                  holes.txtStart.Text = "10"
+                 holes.txtTubeLength.Text = "12x"
+                 holes.btnSave.PerformClick()
+                 Assert.Empty(Rows("select BoreholeNo from Borehole"))
                  holes.txtTubeLength.Text = "12"
                  holes.btnSave.PerformClick()
                  holes.txtBorehole.Text = "P2"
@@ -123,11 +126,13 @@ Public Class AdminTests
                  holes.btnSave.PerformClick()
                  Assert.Equal(Prompt("Holesdone"), Shown.Last())
                  Assert.Equal({"P1|10|12|Y", "P2|20.5|12|Y"}, Rows("select BoreholeNo || '|' || StartDepth || '|' || TubeLength || '|' || ReadOK from Borehole order by BoreholeNo"))
+                 holes.txtStart.Text = "8"
+                 holes.btnSave.PerformClick()
                  holes.cmbBorehole.SelectedValue = "P2"
                  Assert.Equal("20.5", holes.txtStart.Text)
                  holes.txtStart.Text = "18"
                  holes.btnSave.PerformClick()
-                 Assert.Equal({"18"}, Rows("select StartDepth from Borehole where BoreholeNo = 'P2'"))
+                 Assert.Equal({"8", "18"}, Rows("select StartDepth from Borehole order by BoreholeNo"))
                  StoreRun("P2", Now, 1.5)
                  holes.btnDelete.PerformClick()
                  Assert.Equal(Prompt("Deleted"), Shown.Last())
