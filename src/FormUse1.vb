@@ -43,6 +43,10 @@ Public Class FormUse1
         ''''''''''''
         contactProbe()
 
+        ' The site list is built first, so the last site used can be selected in it.
+        If buildSiteList(cmbSite) Then
+            strSiteCode = cmbSite.SelectedValue.ToString
+        End If
         ' CreateSubKey also opens an existing key. On first run it has no values and no site is
         ' preselected.
         rKey = OpenNETCF.Win32.Registry.LocalMachine.CreateSubKey("Software\ZALRIDOR\LastUsed") 'this will load the site code if last saved
@@ -58,9 +62,6 @@ Public Class FormUse1
             Next
         End If
 
-        If buildSiteList(cmbSite) Then
-            strSiteCode = cmbSite.SelectedValue.ToString
-        End If
         dtReadingsDate = Now
         strReadingsDate = dateToString(dtReadingsDate)
     End Sub

@@ -27,7 +27,8 @@ Namespace BeltaTec
 
         Public Sub Open()
             Dim fd As Integer = Syscall.open(PortName, OpenFlags.O_RDWR Or OpenFlags.O_NOCTTY)
-            If fd < 0 Then Throw New IOException("The port '" & PortName & "' does not exist.")
+            ' A path that is missing: FileNotFoundException, an IOException like the one of a missing port.
+            If fd < 0 Then Throw New FileNotFoundException("The port '" & PortName & "' does not exist.", PortName)
             port = New UnixStream(fd, True)
             Dim listener As New Thread(AddressOf listen)
             listener.IsBackground = True

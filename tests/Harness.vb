@@ -19,6 +19,9 @@ Public Module Harness
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private uiThread As Thread
     Private answerer As Windows.Forms.Timer
+    Private driver As Windows.Forms.Timer
+    Private ReadOnly dialogs As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly probeProcesses As New List(Of Process)
 
     ''' <summary>
     ''' Application.Exit leaves a quit message that ends the next modal loop at once; a test that
@@ -48,6 +51,12 @@ Public Module Harness
                              f.Close()
                          Next
                          CommRoutines.closeComms()
+                         probeProcesses.Reverse()
+                         For Each p As Process In probeProcesses
+                             p.Kill()
+                             p.WaitForExit()
+                         Next
+                         probeProcesses.Clear()
                          If exits Then MessageBox.Show("quit")
                          done.Set()
                      End Try
@@ -76,11 +85,35 @@ Public Module Harness
         MiscRoutines.strSiteName = Nothing
         Shown.Clear()
         Answers.Clear()
+        dialogs.Clear()
         If answerer Is Nothing Then
             answerer = New Windows.Forms.Timer With {.Interval = 20}
             AddHandler answerer.Tick, AddressOf answer
             answerer.Start()
+            driver = New Windows.Forms.Timer With {.Interval = 20}
+            AddHandler driver.Tick, AddressOf drive
+            driver.Start()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action once on the next form of type T that shows, e.g. a modal dialog. Its own
+    ''' timer drives it, so that message boxes that it opens are still answered.
+    ''' </summary>
+    Public Sub WhenShown(Of T As Form)(ByVal action As Action(Of T))
+        dialogs.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) action(CType(f, T))))
+    End Sub
+
+    Private Sub drive(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            Dim waiting As Integer = dialogs.FindIndex(Function(d) d.Key Is f.GetType())
+            If waiting >= 0 AndAlso f.Visible Then
+                Dim act As Action(Of Form) = dialogs(waiting).Value
+                dialogs.RemoveAt(waiting)
+                act(f)
+                Exit For
+            End If
+        Next
     End Sub
 
     Private Sub answer(ByVal sender As Object, ByVal e As EventArgs)
@@ -103,6 +136,39 @@ Public Module Harness
             Thread.Sleep(10)
         End While
         Return condition()
+    End Function
+
+    ''' <summary>
+    ''' Links COM8 in the working folder to the probe stand-in through socat, with these data files.
+    ''' </summary>
+    Public Sub StartProbe(ByVal calibration As String, ByVal readings As String)
+        File.WriteAllText(Path.Combine(Home, "calibration.txt"), calibration)
+        File.WriteAllText(Path.Combine(Home, "readings.txt"), readings)
+        File.Delete(Path.Combine(Home, "COM8"))
+        File.Delete(Path.Combine(Home, "PROBE"))
+        probeProcesses.Add(start("socat", "pty,raw,echo=0,link=COM8 pty,raw,echo=0,link=PROBE"))
+        Pump(Function() File.Exists(Path.Combine(Home, "PROBE")), 5)
+        Dim bin As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c))
+        Dim probe As String = Path.Combine(bin.Parent.Parent.Parent.Parent.FullName, "stubs", "probe", "bin", bin.Parent.Name, bin.Name, "Probe.exe")
+        probeProcesses.Add(start("mono", """" & probe & """ PROBE calibration.txt readings.txt"))
+    End Sub
+
+    Private Function start(ByVal program As String, ByVal arguments As String) As Process
+        Return Process.Start(New ProcessStartInfo(program, arguments) With {.WorkingDirectory = Home, .UseShellExecute = False})
+    End Function
+
+    ''' <summary>
+    ''' The calibration file of a probe calibrated on that day (polynomial -12.5 + 5 V + 0.01 V^2).
+    ''' </summary>
+    Public Function Calibration(ByVal calibrated As Date) As String
+        Return "probe = 1234" & vbLf & "samples = 10" & vbLf & "units = M" & vbLf & "operator = ABC" & vbLf &
+               "date = " & calibrated.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture) & vbLf &
+               "AP = -12.5 5 0.01 0 0 0" & vbLf & "AC = 0 0 0 0 0 0" & vbLf & "BP = 0 0 0 0 0 0" & vbLf & "BC = 0 0 0 0 0 0"
+    End Function
+
+    Public Function Polynomial(ByVal word As Integer) As Double
+        Dim volts As Double = word / 13106.8
+        Return -12.5 + 5 * volts + 0.01 * volts ^ 2
     End Function
 
     Public Function Prompt(ByVal key As String) As String
