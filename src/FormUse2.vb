@@ -684,6 +684,17 @@ NextReading:
 
     End Sub
 
+    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+        ' The last set is the profile's readings of the past week before today, newest first.
+        Dim strLast As String = ""
+        Dim drLast As SqlCeDataReader = getLastReadingSet(strCurrentHole)
+        While drLast.Read()
+            strLast &= drLast("ReadingNo") & "   " & CDbl(drLast("A0Reading")).ToString("##0.000") & vbCrLf
+        End While
+        drLast.Close()
+        MessageBox.Show(strLast)
+    End Sub
+
     Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
 
         Dim int As Integer

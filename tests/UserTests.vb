@@ -269,3 +269,29 @@ Public Class UserTests
              End Sub, exits:=True)
     End Sub
 End Class
+
+''' <summary>
+''' Show last set: the profile's readings from the past week, before today.
+''' </summary>
+Public Class LastSetTests
+    <Fact>
+    Public Sub ShowLastSetListsReadingsOfThePastWeekBeforeToday()
+        OnUi(Sub()
+                 MakeSite("RIDGE", 1)
+                 DataRoutines.SaveHole("P1", "3", "5", "1", "", "M"c, "N"c)
+                 StoreRun("P1", Now.AddDays(-10), 9.5)
+                 StoreRun("P1", Now.AddDays(-3), 0.25, 0.5)
+                 StoreRun("P1", Now, 7.5)
+                 StartProbe(Calibration(Today), "32767 32767 64")
+                 setupUserForm()
+                 Dim user As FormUse1 = frmUse1
+                 Assert.True(Pump(Function() user.btnBegin.Enabled))
+                 WhenShown(Of FormUse1a)(Sub(f) f.btnCont.PerformClick())
+                 user.btnBegin.PerformClick()
+                 Dim run As FormUse2 = frmUse2
+                 Assert.True(run.MenuItem7.Enabled)
+                 run.MenuItem7.PerformClick()
+                 Assert.Equal("2   0.500" & vbCrLf & "1   0.250" & vbCrLf, Shown.Last())
+             End Sub)
+    End Sub
+End Class
