@@ -56,7 +56,8 @@ Public Class Form1
     Private Sub MenuActionExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
 
 
-        ' shutDown closes the port and the database, then Application.Exit closes every form and ends the program.
+        ' shutDown closes the port and the database, then Application.Exit closes every form and
+        ' ends the program.
         shutDown()
 
     End Sub

@@ -14,6 +14,11 @@ Namespace System.Data.SqlServerCe
         ''' Takes "Data Source = folder\file.sdf"; SQLite is native code, so the backslashes are
         ''' turned here.
         ''' </summary>
+        Shared Sub New()
+            SqliteFunction.RegisterFunction(GetType(GetDateFunction))
+            SqliteFunction.RegisterFunction(GetType(DateDiffFunction))
+        End Sub
+
         Public Sub New(ByVal connectionString As String)
             Path = connectionString.Substring(connectionString.IndexOf("="c) + 1).Trim().Replace("\"c, "/"c)
         End Sub
@@ -21,8 +26,6 @@ Namespace System.Data.SqlServerCe
         Public Sub Open()
             ' SQL Server CE does not create a missing database on Open.
             If Not File.Exists(Path) Then Throw New SqlCeException("The database file cannot be found. [ Data Source = " & Path & " ]", 25046)
-            SqliteFunction.RegisterFunction(GetType(GetDateFunction))
-            SqliteFunction.RegisterFunction(GetType(DateDiffFunction))
             Sqlite = New SqliteConnection("Data Source=" & Path)
             Sqlite.Open()
         End Sub
@@ -122,7 +125,7 @@ Namespace System.Data.SqlServerCe
     ''' getdate(): the local date and time.
     ''' </summary>
     <SqliteFunction(Name:="getdate", Arguments:=0, FuncType:=FunctionType.Scalar)>
-    Public Class GetDateFunction
+    Friend Class GetDateFunction
         Inherits SqliteFunction
         Public Overrides Function Invoke(ByVal args() As Object) As Object
             Return Now.ToString("yyyy-MM-dd HH:mm:ss")
@@ -134,7 +137,7 @@ Namespace System.Data.SqlServerCe
     ''' the program writes them (en-US) or as getdate() gives them.
     ''' </summary>
     <SqliteFunction(Name:="datediff", Arguments:=3, FuncType:=FunctionType.Scalar)>
-    Public Class DateDiffFunction
+    Friend Class DateDiffFunction
         Inherits SqliteFunction
         Public Overrides Function Invoke(ByVal args() As Object) As Object
             If Not String.Equals(CStr(args(0)), "dd", StringComparison.OrdinalIgnoreCase) Then Throw New NotSupportedException("datediff: only dd")
