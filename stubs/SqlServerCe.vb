@@ -10,15 +10,15 @@ Namespace System.Data.SqlServerCe
         Friend ReadOnly Path As String
         Friend Sqlite As SqliteConnection
 
-        ''' <summary>
-        ''' Takes "Data Source = folder\file.sdf"; SQLite is native code, so the backslashes are
-        ''' turned here.
-        ''' </summary>
         Shared Sub New()
             SqliteFunction.RegisterFunction(GetType(GetDateFunction))
             SqliteFunction.RegisterFunction(GetType(DateDiffFunction))
         End Sub
 
+        ''' <summary>
+        ''' Takes "Data Source = folder\file.sdf"; SQLite is native code, so the backslashes are
+        ''' turned here.
+        ''' </summary>
         Public Sub New(ByVal connectionString As String)
             Path = connectionString.Substring(connectionString.IndexOf("="c) + 1).Trim().Replace("\"c, "/"c)
         End Sub

@@ -24,6 +24,7 @@ Public Module Harness
     Private ReadOnly probeProcesses As New List(Of Process)
 
     ''' <summary>
+    ''' Runs one test on the message-loop thread, then closes its forms, port and probe.
     ''' Application.Exit leaves a quit message that ends the next modal loop at once; a test that
     ''' exits lets a message box take it.
     ''' </summary>
@@ -41,26 +42,26 @@ Public Module Harness
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEventSlim()
         Dim job As Action = Sub()
-                     Try
-                         Fresh()
-                         body()
-                     Catch ex As Exception
-                         failure = ex
-                     Finally
-                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                             f.Close()
-                         Next
-                         CommRoutines.closeComms()
-                         probeProcesses.Reverse()
-                         For Each p As Process In probeProcesses
-                             p.Kill()
-                             p.WaitForExit()
-                         Next
-                         probeProcesses.Clear()
-                         If exits Then MessageBox.Show("quit")
-                         done.Set()
-                     End Try
-                 End Sub
+                                Try
+                                    Fresh()
+                                    body()
+                                Catch ex As Exception
+                                    failure = ex
+                                Finally
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        f.Close()
+                                    Next
+                                    CommRoutines.closeComms()
+                                    probeProcesses.Reverse()
+                                    For Each p As Process In probeProcesses
+                                        p.Kill()
+                                        p.WaitForExit()
+                                    Next
+                                    probeProcesses.Clear()
+                                    If exits Then MessageBox.Show("quit")
+                                    done.Set()
+                                End Try
+                            End Sub
         work.Add(job)
         Assert.True(done.Wait(TimeSpan.FromMinutes(3)), "the test hung")
         If failure IsNot Nothing Then ExceptionDispatchInfo.Capture(failure).Throw()
