@@ -1,5 +1,6 @@
 ' Stand-in for the OpenNETCF registry and sound classes (a Windows CE library that no host here has):
-' they hand on to Microsoft.Win32.Registry, which Mono keeps in files, and to System.Media.SystemSounds.
+' they hand on to Microsoft.Win32.Registry, which Mono keeps in files. The handheld's speaker is a device:
+' its beep is Console.Beep (the terminal's bell), since Mono's System.Media player never ends where there is no sound card.
 Namespace OpenNETCF.Win32
     Public Class Registry
         Public Shared ReadOnly LocalMachine As New RegistryKey(Global.Microsoft.Win32.Registry.LocalMachine)
@@ -34,10 +35,12 @@ End Namespace
 
 Namespace OpenNETCF.Media.SoundPlayer
     Public Class SystemSounds
-        Public Shared ReadOnly Property Asterisk As Global.System.Media.SystemSound
-            Get
-                Return Global.System.Media.SystemSounds.Asterisk
-            End Get
-        End Property
+        Public Shared ReadOnly Asterisk As New SystemSound
+    End Class
+
+    Public Class SystemSound
+        Public Sub Play()
+            Console.Beep()
+        End Sub
     End Class
 End Namespace
