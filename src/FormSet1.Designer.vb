@@ -136,7 +136,7 @@ Partial Class FormSet1
         Me.btnRead.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Bold)
         Me.btnRead.Location = New System.Drawing.Point(182, 71)
         Me.btnRead.Name = "btnRead"
-        Me.btnRead.Size = New System.Drawing.Size(53, 20)
+        Me.btnRead.Size = New System.Drawing.Size(53, 23)
         Me.btnRead.TabIndex = 4
         Me.btnRead.Text = "READ"
         '

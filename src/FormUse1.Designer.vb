@@ -126,7 +126,7 @@ Partial Class FormUse1
         '
         Me.btnBegin.Location = New System.Drawing.Point(63, 178)
         Me.btnBegin.Name = "btnBegin"
-        Me.btnBegin.Size = New System.Drawing.Size(119, 20)
+        Me.btnBegin.Size = New System.Drawing.Size(119, 22)
         Me.btnBegin.TabIndex = 11
         Me.btnBegin.Text = "Get Readings"
         '

@@ -91,7 +91,7 @@ Partial Class FormUse1a
         '
         Me.btnCont.Location = New System.Drawing.Point(70, 190)
         Me.btnCont.Name = "btnCont"
-        Me.btnCont.Size = New System.Drawing.Size(97, 20)
+        Me.btnCont.Size = New System.Drawing.Size(97, 22)
         Me.btnCont.TabIndex = 9
         Me.btnCont.Text = "CONTINUE"
         '
