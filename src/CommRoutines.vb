@@ -3,7 +3,7 @@ Imports System.IO.Ports
 Module CommRoutines
     Private blnReturn As Boolean
     Public WithEvents sPort As SerialPort
-    Public Sub openComms()
+    Public Sub openComms(Optional ByVal blnRetry As Boolean = False)
         ' An earlier instance is closed first so the new one can open the same port.
         If sPort IsNot Nothing Then
             If sPort.IsOpen Then
@@ -26,10 +26,10 @@ Module CommRoutines
         Try
             sPort.Open()
         Catch ex As Exception
-            ' Only error 57 triggers another open attempt. Any other failure is swallowed and the
+            ' Only error 57 triggers one more open attempt. Any other failure is swallowed and the
             ' port stays closed.
-            If Err.Number = 57 Then
-                openComms()
+            If Err.Number = 57 And Not blnRetry Then
+                openComms(True)
             End If
         End Try
     End Sub
@@ -58,6 +58,7 @@ Module CommRoutines
     Friend Function commSend(ByVal strTheString As String) As Boolean
         Try
             sPort.WriteLine(strTheString)
+            commSend = True
         Catch ex As Exception
         End Try
     End Function

@@ -58,9 +58,8 @@ Module DataRoutines
             execParams = objCmd.ExecuteNonQuery
         Catch eX As SqlCeException
             MessageBox.Show(commString)
-            ' Callers receive the SqlCeException's InnerException, not the SqlCeException itself,
-            ' and that inner exception may be Nothing.
-            Throw New Exception("Error in CommExec!", eX.InnerException)
+            ' Callers receive the SqlCeException itself, with its message and native error.
+            Throw
         End Try
     End Function
 
@@ -73,6 +72,7 @@ Module DataRoutines
 
         Catch eX As Exception
             Dim intResult As Int16 = 1
+            Throw
         End Try
     End Function
 
@@ -120,6 +120,7 @@ Module DataRoutines
             drReading.Close()
 
         End While
+        drCE.Close()
 
     End Function
 
@@ -145,14 +146,14 @@ Module DataRoutines
 
             Case "DL"
 
-                ' Refs rows are removed before their Reading rows. Each delete matches on site and
-                ' date only, so refs of any hole sharing that date go too.
-                strComm = "select Readingdate from reading where SiteCode = @p0 and Downloaded = 'Y'"
+                ' Refs rows are removed before their Reading rows. Each delete matches on site, date
+                ' and hole, so refs of another hole's readings of that date stay.
+                strComm = "select Readingdate, BoreholeNo from reading where SiteCode = @p0 and Downloaded = 'Y'"
                 CE_DataReader = readParams(strComm, strSiteCode)
                 While CE_DataReader.Read
                     strComm = "delete from refs where sitecode = @p0 " & _
-                              " and ReadingDate = @p1"
-                    execParams(strComm, strSiteCode, CE_DataReader("Readingdate"))
+                              " and ReadingDate = @p1 and BoreholeNo = @p2"
+                    execParams(strComm, strSiteCode, CE_DataReader("Readingdate"), CE_DataReader("BoreholeNo"))
                 End While
 
                 CE_DataReader.Close()
@@ -376,8 +377,8 @@ Module DataRoutines
             End Try
 
         Catch eX As Exception
-            ' Save errors already carry an inner exception and are passed on with it. Others, such
-            ' as a null reader from the count query, are wrapped as a checking error.
+            ' Save errors already carry an inner exception and are passed on with it. Others without
+            ' one, such as a failed count query, are wrapped as a checking error.
             If eX.InnerException Is Nothing Then
                 Throw New Exception("Error on checking reading", eX)
             Else

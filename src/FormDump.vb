@@ -7,9 +7,10 @@ Public Class FormDump
         Me.ControlBox = False
         Me.MinimizeBox = False
         labDone1.Visible = False
-        MiscRoutines.buildSiteList(cmbSite)
-        ' With no site selected, SelectedValue is Nothing and ToString throws.
-        MiscRoutines.strSiteCode = cmbSite.SelectedValue.ToString
+        ' With no site in the list there is no selected value to take.
+        If MiscRoutines.buildSiteList(cmbSite) Then
+            MiscRoutines.strSiteCode = cmbSite.SelectedValue.ToString
+        End If
 
     End Sub
 

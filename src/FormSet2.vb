@@ -40,7 +40,8 @@ Public Class FormSet2
             MessageBox.Show(resMgr.GetString("Holesdone"))
             enterAmendMode()
         End If
-        clearScreen()
+        ' In amend mode the fields hold the hole loaded by enterAmendMode.
+        If NeworAmend = "N" Then clearScreen()
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
@@ -80,7 +81,7 @@ Public Class FormSet2
                             btnDelete.Visible = False
                         End If
                     End If
-                    clearScreen()
+                    If NeworAmend = "N" Then clearScreen()
                 Else
                     MessageBox.Show("Error on save")
                 End If
@@ -161,12 +162,12 @@ Public Class FormSet2
         txtBorehole.Visible = False
         ' The combo is made visible before SelectedIndex is set. That way the change handler loads
         ' the first hole into the fields; Mono raises no change when the index is already 0, so
-        ' getHole is then called here.
+        ' getHole is also called here.
         cmbBorehole.Visible = True
         btnDelete.Visible = True
         blnAllDone = True
         cmbBorehole.SelectedIndex = 0
-        If NeworAmend = "N" Then getHole()
+        getHole()
         MenuItem5.Enabled = True
     End Sub
 
@@ -183,13 +184,14 @@ Public Class FormSet2
         ' or showing Delete. Only a selection made while the combo is visible runs getHole.
         If cmbBorehole.Visible = True Then
             getHole()
-            btnDelete.Visible = True
+            btnDelete.Visible = (NeworAmend = "A")
         End If
     End Sub
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         If cmbBorehole.SelectedValue.ToString <> "" Then
             deleteHole(cmbBorehole.SelectedValue.ToString)
+            intHolesSetUp = intHolesSetUp - 1
             MessageBox.Show(resMgr.GetString("Deleted"))
             popBoreholeCombo(cmbBorehole)
             blnAllDone = False

@@ -61,6 +61,7 @@ Public Class FormUse1
                 End If
             Next
         End If
+        rKey.Close()
 
         dtReadingsDate = Now
         strReadingsDate = dateToString(dtReadingsDate)
@@ -71,11 +72,15 @@ Public Class FormUse1
         ' to show begin and and of data in each line. therefore look for either of these.  WHen you find one then exit.
         Dim SentChar As Char
         ' The array has 256 elements. Read fills at most 255, and the highest offset used is 0x6F.
-        Dim theBuff(255) As Byte
+        ' A frame can arrive in parts, so the bytes are kept until all 0x70 of a C frame are in.
+        Static theBuff(255) As Byte
+        Static iGot As Integer
         Dim dCalDate As Date
 
         ' array contains the chars from probe            
-        sPort.Read(theBuff, 0, 255)
+        iGot += sPort.Read(theBuff, iGot, 255 - iGot)
+        If theBuff(0) = Asc("C") And iGot < &H70 Then Exit Sub
+        iGot = 0
         If theBuff IsNot Nothing Then
             SentChar = Chr(theBuff(0)) 'the first byte read gives the command char
             If SentChar = "C" Then 'it is a memory read command
@@ -115,9 +120,12 @@ Public Class FormUse1
                 BC3 = getFromHiLoMed(theBuff, &H59)
                 BC4 = getFromHiLoMed(theBuff, &H5D)
                 BC5 = getFromHiLoMed(theBuff, &H61)
-                ' Bytes 0x6D, 0x6E and 0x6F hold day, month and years after 2000. A month byte of
-                ' 0 or 13 makes New Date throw inside this serial event.
-                dCalDate = New Date(CInt(theBuff(&H6F)) + 2000, CInt(theBuff(&H6E)), CInt(theBuff(&H6D)))
+                ' Bytes 0x6D, 0x6E and 0x6F hold day, month and years after 2000. A date that is not
+                ' one, such as month 0 where it was never set, leaves dCalDate at its oldest.
+                Try
+                    dCalDate = New Date(CInt(theBuff(&H6F)) + 2000, CInt(theBuff(&H6E)), CInt(theBuff(&H6D)))
+                Catch ex As ArgumentOutOfRangeException
+                End Try
                 ' Only more than 365 whole days warns. A calibration exactly 365 days old passes.
                 If DateDiff(DateInterval.Day, dCalDate, Now) > 365 Then
                     MessageBox.Show(resMgr.GetString("Caldate"))
@@ -174,6 +182,7 @@ Public Class FormUse1
         rKey = OpenNETCF.Win32.Registry.LocalMachine.CreateSubKey("Software\ZALRIDOR\LastUsed")
         ' Form load reads this value on the next start.
         rKey.SetValue("Site", strSiteCode)
+        rKey.Close()
         strOperator = txtOp.Text
         g_borehole = ""
         frmUse2 = New FormUse2
@@ -191,7 +200,7 @@ Public Class FormUse1
     End Sub
 
     Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
-        'As button1_click
-        btnBegin_Click(Me, New System.EventArgs())
+        'As button1_click, and like it only once the calibration is in
+        If btnBegin.Enabled Then btnBegin_Click(Me, New System.EventArgs())
     End Sub
 End Class

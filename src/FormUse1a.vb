@@ -46,7 +46,7 @@ Public Class FormUse1a
                 blnGood = False
                 strErr = "Interval must be a whole number of metres"
             Else
-                strSql = "select NoOfRefs,Ref1 from Borehole where BoreholeNo = '" & Replace(MiscRoutines.g_borehole, "'", "''") & "'"
+                strSql = "select NoOfRefs,Ref1 from Borehole where BoreholeNo = '" & Replace(MiscRoutines.g_borehole, "'", "''") & "' and SiteCode = '" & Replace(MiscRoutines.strSiteCode, "'", "''") & "'"
                 drLup = readData(strSql)
                 drLup.Read()
                 Dim sNo As Int16 = drLup.Item(0)

@@ -174,6 +174,8 @@ Partial Public Class FormUse2
 
         txtA.Text = ""
 NextReading:
+        ' Removed first, so that choosing another hole does not attach the handler a second time.
+        RemoveHandler sPort.DataReceived, AddressOf Me.commReadingsHandler
         AddHandler sPort.DataReceived, AddressOf Me.commReadingsHandler
         EnableWait()
 
@@ -312,12 +314,16 @@ NextReading:
 
     Private Sub showReading(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim inBuf(255) As Byte
+        ' A frame can arrive in parts, so the bytes are kept until all 14 of an R frame are in.
+        Static inBuf(255) As Byte
+        Static iGot As Integer
         Dim dblA0, dblA180 As Double
         Dim dblB0, dblB180 As Double
         Dim A0Volts, A180Volts As Double
 
-        sPort.Read(inBuf, 0, 255)
+        iGot += sPort.Read(inBuf, iGot, 255 - iGot)
+        If inBuf(0) = Asc("R") And iGot < 14 Then Exit Sub
+        iGot = 0
 
 #Region "Processing received data"
         If Not inBuf Is Nothing Then
@@ -371,11 +377,13 @@ NextReading:
 
                         txtA.Text = (dblAReading).ToString("##0.000")
                     End If
-                    ' Busy-waits 2.5 seconds on the UI thread so the value stays visible before it
-                    ' is saved or Accept is offered.
+                    ' Waits 2.5 seconds on the UI thread so the value stays visible before it is
+                    ' saved or Accept is offered; the wait also ends when Timer goes back to 0 at
+                    ' midnight.
                     Start = DateAndTime.Timer
                     Finish = Start + 2.5
-                    Do While DateAndTime.Timer < Finish
+                    Do While DateAndTime.Timer < Finish And DateAndTime.Timer >= Start
+                        Threading.Thread.Sleep(10)
                     Loop
                     If blnZeroPressed = False Then     'Zerp pressed determines whether we ti processing  -0  or for real 
                         processReading()
@@ -399,7 +407,8 @@ NextReading:
                         End If
                         Start = DateAndTime.Timer
                         Finish = Start + 2.0
-                        Do While DateAndTime.Timer < Finish
+                        Do While DateAndTime.Timer < Finish And DateAndTime.Timer >= Start
+                            Threading.Thread.Sleep(10)
                         Loop
                         If blnZeroPressed = False Then
                             processReading()
@@ -415,7 +424,8 @@ NextReading:
                     End If
                 End If
 
-                If iNoOfRefs = 0 Then
+                ' Not once the hole is done: processReading has then enabled the list again.
+                If iNoOfRefs = 0 And Not runDone Then
                     disable(cmbBorehole)
                 End If
 
@@ -865,7 +875,7 @@ NextReading:
                 sql = CStr(dblRef1)
                 'has to be done like this otherwise it will save to a non US database - NOT ROBUST!!
                 sql = sql.Replace(",", ".")
-                sql = "update borehole set Ref1 = " & sql & " where BoreholeNo = '" & Replace(strCurrentHole, "'", "''") & "'"
+                sql = "update borehole set Ref1 = " & sql & " where BoreholeNo = '" & Replace(strCurrentHole, "'", "''") & "' and SiteCode = '" & Replace(strSiteCode, "'", "''") & "'"
                 commExec(sql)
             Case 2
                 dblRef2 = dblAReading

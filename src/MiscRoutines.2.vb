@@ -221,7 +221,7 @@ Partial Module MiscRoutines
         ' CalDate comes from getdate() in the database, not from cCalDate.
         strSQL = "insert into calibration (ProbeNo,Operator,Samples,Units,CalDate) values (" & _
                   cProbe & ",'" & sqlText(strOperator) & "'," & intSamples & ",'" & sqlText(cUnits) & "',getdate())"
-        commExec(strSQL)
+        res = commExec(strSQL) > 0
         Return res
     End Function
     ''' <summary>
@@ -265,7 +265,7 @@ Partial Module MiscRoutines
             strSQL = "Update Site set SiteName = '" & sqlText(strSiteName) & "',Operator = '" & _
                     sqlText(strOperator) & "',Boreholes = " & intBoreholes & " where SiteCode = '" & sqlText(strSiteCode) & "'"
         End If
-        commExec(strSQL)
+        res = commExec(strSQL) > 0
 
         Return res
     End Function
@@ -322,7 +322,7 @@ Partial Module MiscRoutines
         Dim intR As Short
         Dim strSQL As String
         Dim DataReader As SqlServerCe.SqlCeDataReader
-        strSQL = "select count(*) from borehole where sitecode = '" & sqlText(strSiteCode) & "'"
+        strSQL = "select count(*) from borehole where sitecode = '" & sqlText(strSite) & "'"
         DataReader = readData(strSQL)
         ' count(*) always returns exactly one row, so Read needs no check here.
         DataReader.Read()
@@ -466,10 +466,11 @@ Partial Module MiscRoutines
     ''' <param name="waitTime">how long to wait in seconds</param>
     ''' <remarks></remarks>
     Friend Sub wait(ByVal waitTime As Double)
-        ' Blocks the calling thread, spinning until Timer (seconds since midnight) passes the end
-        ' time. The form does not repaint meanwhile.
+        ' Blocks the calling thread until Timer (seconds since midnight) passes the end time, or
+        ' goes back to 0 at midnight. The form does not repaint meanwhile.
         Dim endTime As Double = Microsoft.VisualBasic.Timer + waitTime
-        While Microsoft.VisualBasic.Timer < endTime
+        While Microsoft.VisualBasic.Timer < endTime And Microsoft.VisualBasic.Timer >= endTime - waitTime
+            Threading.Thread.Sleep(10)
         End While
     End Sub
     ''' <summary>

@@ -30,6 +30,10 @@ Namespace OpenNETCF.Win32
         Public Sub SetValue(ByVal name As String, ByVal value As Object)
             key.SetValue(name, value)
         End Sub
+
+        Public Sub Close()
+            key.Close()
+        End Sub
     End Class
 End Namespace
 

@@ -118,6 +118,7 @@ Public Class AdminTests
                  holes.txtStart.Text = "10"
                  holes.txtTubeLength.Text = "12x"
                  holes.btnSave.PerformClick()
+                 Assert.Equal("Error on save", Shown.Last())
                  Assert.Empty(Rows("select BoreholeNo from Borehole"))
                  holes.txtTubeLength.Text = "12"
                  holes.btnSave.PerformClick()
@@ -139,11 +140,27 @@ Public Class AdminTests
                  Assert.Equal({"P1"}, Rows("select BoreholeNo from Borehole"))
                  Assert.Empty(Rows("select BoreholeNo from Reading"))
              End Sub)
+        OnUi(Sub()
+                 MakeSite("DALE2", 3, "P1", "P2")
+                 setupSetupForm()
+                 frmSetup2.Show()
+                 Dim holes As FormSet2 = frmSetup2
+                 holes.btnAmend.PerformClick()
+                 holes.cmbBorehole.SelectedValue = "P2"
+                 holes.btnDelete.PerformClick()
+                 holes.txtBorehole.Text = "P3"
+                 holes.txtStart.Text = "5"
+                 holes.btnSave.PerformClick()
+                 Assert.DoesNotContain(Prompt("Holesdone"), Shown)
+             End Sub)
     End Sub
 
     <Fact>
     Public Sub DownloadWritesOneFilePerProfileAndDateAndMarksReadings()
         OnUi(Sub()
+                 setupDumpForm()
+                 Assert.Equal({Prompt("Nodata")}, Shown)
+                 Shown.Clear()
                  MakeSite("HILL1", 2, "P1", "P2")
                  StoreRun("P1", New Date(2026, 12, 1, 9, 30, 0), 1.25, -0.5)
                  StoreRun("P1", New Date(2026, 12, 8, 14, 5, 0), 1.5)
@@ -219,7 +236,7 @@ Public Class AdminTests
                  welcome.MenuItem2.PerformClick()
                  Pump(Function() welcome.IsDisposed, 5)
                  Assert.True(welcome.IsDisposed)
-                 Assert.Null(DataRoutines.readData("select SiteCode from Site"))
+                 Assert.ThrowsAny(Of InvalidOperationException)(Function() DataRoutines.readData("select SiteCode from Site"))
              End Sub, exits:=True)
     End Sub
 End Class

@@ -73,6 +73,8 @@ Public Class UserTests
                  setupUserForm()
                  Assert.Equal({Prompt("Noprobe")}, Shown)
                  Assert.False(CType(frmUse1, FormUse1).btnBegin.Enabled)
+                 CType(frmUse1, FormUse1).MenuItem4.PerformClick()
+                 Assert.Empty(Application.OpenForms.OfType(Of FormUse2)())
              End Sub)
         OnUi(Sub()
                  MakeSite("RIDGE", 1)
@@ -82,20 +84,26 @@ Public Class UserTests
                  Assert.Equal({Prompt("Nocals")}, Shown)
                  Assert.False(CType(frmUse1, FormUse1).btnBegin.Enabled)
              End Sub)
-        OnUi(Sub()
-                 MakeSite("RIDGE", 1)
-                 StartProbe(Calibration(Today.AddDays(-366)), Steady)
-                 setupUserForm()
-                 Dim user As FormUse1 = frmUse1
-                 Assert.True(Pump(Function() user.btnBegin.Enabled))
-                 Assert.Equal({Prompt("Caldate")}, Shown)
-             End Sub)
+        ' Over a year old, and never set (month 0).
+        For Each stale As String In {Calibration(Today.AddDays(-366)), Text.RegularExpressions.Regex.Replace(Calibration(Today), "date = .*", "date = 00/00/2000")}
+            OnUi(Sub()
+                     MakeSite("RIDGE", 1)
+                     StartProbe(stale, Steady)
+                     setupUserForm()
+                     Dim user As FormUse1 = frmUse1
+                     Assert.True(Pump(Function() user.btnBegin.Enabled))
+                     Assert.Equal({Prompt("Caldate")}, Shown)
+                 End Sub)
+        Next
     End Sub
 
     <Fact>
     Public Sub RunParametersAreCheckedAndStoredOnTheProfile()
         OnUi(Sub()
+                 MakeSite("DALE", 1, "P1")
+                 DataRoutines.commExec("update Borehole set NoOfRefs = 1, Ref1 = 0.5")
                  Dim user As FormUse1 = connect(Steady)
+                 user.cmbSite.SelectedValue = "RIDGE"
                  WhenShown(Of FormUse1a)(Sub(f)
                                              f.nudRefs.Value = 2
                                              f.txtInt.Text = "1.5"
@@ -107,7 +115,7 @@ Public Class UserTests
                                          End Sub)
                  user.btnBegin.PerformClick()
                  Assert.Equal({"Interval must be a whole number of metres", "Error in Interval field."}, Shown)
-                 Assert.Equal({"2|1"}, Rows("select NoOfRefs || '|' || Interval from Borehole"))
+                 Assert.Equal({"2|1"}, Rows("select NoOfRefs || '|' || Interval from Borehole where SiteCode = 'RIDGE'"))
                  Dim run As FormUse2 = frmUse2
                  Assert.Equal("3", run.txtDepth.Text)
                  Assert.Equal(Prompt("Ref2"), run.labZeros.Text)
@@ -167,6 +175,23 @@ Public Class UserTests
                  read(run.btnRead, Function() run.btnRead.Enabled)
                  Assert.Equal({"1|3"}, Rows("select ReadingNo || '|' || Depth from Reading"))
                  Assert.Equal("2", run.txtDepth.Text)
+                 Answers.Enqueue(DialogResult.Yes)
+                 read(run.btnRead, Function() run.btnRead.Enabled)
+                 Answers.Enqueue(DialogResult.Yes)
+                 read(run.btnRead, Function() Shown.Contains(Prompt("Bholedone")))
+                 Assert.True(run.cmbBorehole.Enabled)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAnotherProfileTakesEachReadingOnce()
+        OnUi(Sub()
+                 Dim user As FormUse1 = connect(Steady)
+                 DataRoutines.SaveHole("P2", "2", "5", "1", "", "M"c, "N"c)
+                 Dim run As FormUse2 = begin(user, 0)
+                 run.cmbBorehole.SelectedValue = "P2"
+                 read(run.btnRead, Function() run.btnRead.Enabled)
+                 Assert.Equal({"P2|1"}, Rows("select BoreholeNo || '|' || ReadingNo from Reading"))
              End Sub)
     End Sub
 

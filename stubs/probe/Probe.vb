@@ -43,8 +43,16 @@ Module Probe
         Loop
     End Sub
 
+    ''' <summary>
+    ''' A frame longer than 4 bytes goes out in two parts, 200 ms apart, as a serial line may deliver it.
+    ''' </summary>
     Private Sub send(ByVal frame() As Byte)
-        port.Write(frame, 0, frame.Length)
+        Dim first As Integer = Math.Min(4, frame.Length)
+        port.Write(frame, 0, first)
+        port.Flush()
+        If first = frame.Length Then Return
+        Thread.Sleep(200)
+        port.Write(frame, first, frame.Length - first)
         port.Flush()
     End Sub
 
@@ -80,10 +88,11 @@ Module Probe
         For i As Integer = 0 To 2
             frame(&H6A + i) = CByte(Asc(values("operator").PadRight(3)(i)))
         Next
-        Dim calibrated As Date = Date.ParseExact(values("date"), "dd/MM/yyyy", CultureInfo.InvariantCulture)
-        frame(&H6D) = CByte(calibrated.Day)
-        frame(&H6E) = CByte(calibrated.Month)
-        frame(&H6F) = CByte(calibrated.Year - 2000)
+        ' Day, month and year as the probe's memory holds them: 00/00/2000 where it was never set.
+        Dim dmy() As Integer = values("date").Split("/"c).Select(Function(x) CInt(x)).ToArray()
+        frame(&H6D) = CByte(dmy(0))
+        frame(&H6E) = CByte(dmy(1))
+        frame(&H6F) = CByte(dmy(2) - 2000)
         Return frame
     End Function
 
