@@ -119,11 +119,14 @@ Partial Public Class FormUse2
             dblRef3 = .Ref3
         End With
         iCurrentReading = 1
+        decCurrentDepth = decStart
     End Sub
 
     Private Sub initReadings()
 
         dudBack.Text = 0
+        ' Mono keeps the index through Clear, and its next SelectedIndex would read that old item.
+        dudBack.SelectedIndex = -1
         dudBack.Items.Clear()
         dudBack.Enabled = False
         btnBack.Enabled = False

@@ -191,7 +191,12 @@ Public Class UserTests
                  Dim run As FormUse2 = begin(user, 0)
                  run.cmbBorehole.SelectedValue = "P2"
                  read(run.btnRead, Function() run.btnRead.Enabled)
-                 Assert.Equal({"P2|1"}, Rows("select BoreholeNo || '|' || ReadingNo from Reading"))
+                 Assert.Equal({"P2|1|2"}, Rows("select BoreholeNo || '|' || ReadingNo || '|' || Depth from Reading"))
+                 read(run.btnRead, Function() Shown.Count > 0)
+                 run.cmbBorehole.SelectedValue = "P1"
+                 read(run.btnRead, Function() run.btnRead.Enabled)
+                 Assert.Equal({Prompt("Bholedone")}, Shown)
+                 Assert.Equal({"P1|1|3"}, Rows("select BoreholeNo || '|' || ReadingNo || '|' || Depth from Reading where BoreholeNo = 'P1'"))
              End Sub)
     End Sub
 
