@@ -1,7 +1,7 @@
 Public Class FormDump
     Inherits System.Windows.Forms.Form
 
-    Private Sub FormDump1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormDump_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Without a control box the user can only leave through the Exit or Start again menu
         ' items.
         Me.ControlBox = False

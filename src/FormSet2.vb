@@ -17,7 +17,7 @@ Public Class FormSet2
         frmUse1.Show()
     End Sub
 
-    Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSet2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim holearr As New ArrayList
         ControlBox = False
         MinimizeBox = False

@@ -14,7 +14,7 @@ Public Class FormUse1
 
     End Sub
 
-    Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormUse1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'sets up all the defaults and opens the comms ready for sending and reading using serial routines
         Me.ControlBox = False
         Me.MinimizeBox = False

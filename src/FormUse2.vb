@@ -65,7 +65,7 @@ Partial Public Class FormUse2
 
 #Region "Form loading"
 
-    Private Sub Form6_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormUse2_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ControlBox = False
         MinimizeBox = False
 
